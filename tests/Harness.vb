@@ -1,0 +1,133 @@
+Imports System.Net
+Imports System.Runtime.InteropServices
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts Firefly as My.MyApplication does, on a thread of its own, with the command line a
+''' user would type, settings in a scratch registry and pages served on 127.0.0.1.
+''' </summary>
+Public Class Harness
+    Implements IDisposable
+    Public Shared ReadOnly Folder As String = IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location)
+    Public Shared ReadOnly Pages As New Dictionary(Of String, String)
+    Public Shared Site As String
+    Shared Listener As HttpListener
+    Public Form As Form1
+    Dim UiThread As Thread
+
+    <DllImport("__Internal")>
+    Shared Function mono_runtime_set_main_args(ByVal argc As Integer, <MarshalAs(UnmanagedType.LPArray, ArraySubType:=UnmanagedType.LPStr)> ByVal argv As String()) As Integer
+    End Function
+
+    Shared Sub New()
+        Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
+        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", IO.Path.Combine(Folder, "registry"))
+        Listener = New HttpListener
+        Dim Port As Integer = New Random().Next(20000, 60000)
+        Site = "http://127.0.0.1:" & Port & "/"
+        Listener.Prefixes.Add(Site)
+        Listener.Start()
+        Dim Server As New Thread(AddressOf Serve)
+        Server.IsBackground = True
+        Server.Start()
+    End Sub
+
+    Shared Sub Serve()
+        Do
+            Dim Context As HttpListenerContext = Listener.GetContext()
+            Dim Body As String = Nothing
+            SyncLock Pages
+                If Not Pages.TryGetValue(Context.Request.Url.AbsolutePath, Body) Then Context.Response.StatusCode = 404 : Body = "<html><head><title>Not Found</title></head></html>"
+            End SyncLock
+            Dim Data As Byte() = Text.Encoding.UTF8.GetBytes(Body)
+            Context.Response.OutputStream.Write(Data, 0, Data.Length)
+            Context.Response.Close()
+        Loop
+    End Sub
+
+    ''' <summary>Serves a page with the given title at path and gives back its URL.</summary>
+    Public Shared Function Page(ByVal path As String, ByVal title As String) As String
+        SyncLock Pages
+            Pages(path) = "<html><head><title>" & title & "</title></head><body>" & title & "</body></html>"
+        End SyncLock
+        Return Site & path.TrimStart("/"c)
+    End Function
+
+    ''' <summary>Forgets the saved settings, history and bookmarks, as on a first run.</summary>
+    Public Shared Sub FirstRun()
+        If IO.Directory.Exists(IO.Path.Combine(Folder, "registry")) Then IO.Directory.Delete(IO.Path.Combine(Folder, "registry"), True)
+        For Each Name As String In {"fireflyhist.ini", "bookmarks.ini"}
+            IO.File.Delete(IO.Path.Combine(Folder, Name))
+        Next
+        For Each Name As String In IO.Directory.GetFiles(Folder, "*.bmp")
+            IO.File.Delete(Name)
+        Next
+    End Sub
+
+    Public Sub New(ByVal ParamArray args As String())
+        Dim Argv As New List(Of String)
+        Argv.Add(IO.Path.Combine(Folder, "Firefly.exe"))
+        Argv.AddRange(args)
+        mono_runtime_set_main_args(Argv.Count, Argv.ToArray)
+        UiThread = New Thread(Sub() Call New My.MyApplication().Run(args))
+        UiThread.SetApartmentState(ApartmentState.STA)
+        UiThread.Start()
+        Dim Until As Date = Now.AddSeconds(30)
+        Do While Form Is Nothing And Now < Until
+            Thread.Sleep(100)
+            For Each Open As Form In Application.OpenForms
+                If TypeOf Open Is Form1 Then Form = Open
+            Next
+        Loop
+        WaitFor(Function() Form.IsHandleCreated AndAlso Form.Timer1.Enabled)
+        Settle()
+    End Sub
+
+    ''' <summary>Runs work on Firefly's UI thread.</summary>
+    Public Function Ui(Of T)(ByVal work As Func(Of T)) As T
+        Return Form.Invoke(work)
+    End Function
+
+    Public Sub Ui(ByVal work As Action)
+        Form.Invoke(work)
+    End Sub
+
+    Public Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 15) As Boolean
+        Dim Until As Date = Now.AddSeconds(seconds)
+        Do Until Now > Until
+            If Form IsNot Nothing AndAlso Form.IsHandleCreated AndAlso Ui(condition) Then Return True
+            Thread.Sleep(100)
+        Loop
+        Return False
+    End Function
+
+    ''' <summary>Lets pending loads, icon look-ups and timers run.</summary>
+    Public Sub Settle(Optional ByVal milliseconds As Integer = 1500)
+        Thread.Sleep(milliseconds)
+        Ui(Sub() Application.DoEvents())
+    End Sub
+
+    ''' <summary>Types into the URL box and presses Go, as a user does.</summary>
+    Public Sub Go(ByVal url As String)
+        Ui(Sub()
+               Form.UrlBox.Text = url
+               Form.Button1.PerformClick()
+           End Sub)
+    End Sub
+
+    Public ReadOnly Property Caption As String
+        Get
+            Return Ui(Function() Form.Text)
+        End Get
+    End Property
+
+    ''' <summary>Closes the main window, as the user does, and waits for the program to end.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If UiThread.IsAlive Then
+            Ui(Sub() Form.Close())
+            UiThread.Join(30000)
+        End If
+    End Sub
+End Class
