@@ -261,6 +261,9 @@ L0:
             item.SubItems.Add(SiteText)
             ListView1.Items.Add(item)
         Next
+        ' A missing history file left its handler active at L0. It is closed first, or the empty
+        ' settings of a first run would end Load below.
+        On Error GoTo -1
         On Error Resume Next
 
 
@@ -409,6 +412,8 @@ L0:
                 Browser4.Refresh()
             Case Is = 4
                 Browser5.Refresh()
+            Case Is = 5
+                Browser6.Refresh()
         End Select
     End Sub
     ''' <summary>

@@ -1,4 +1,5 @@
 Imports System.Net
+Imports System.Reflection
 Imports System.Runtime.InteropServices
 Imports System.Threading
 
@@ -12,6 +13,7 @@ Public Class Harness
     Implements IDisposable
     Public Shared ReadOnly Folder As String = IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location)
     Public Shared ReadOnly Pages As New Dictionary(Of String, String)
+    Public Shared ReadOnly Hits As New Dictionary(Of String, Integer)
     Public Shared Site As String
     Shared Listener As HttpListener
     Public Form As Form1
@@ -23,7 +25,8 @@ Public Class Harness
 
     Shared Sub New()
         Environment.SetEnvironmentVariable("MONO_BROWSER_ENGINE", "webkit")
-        Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", IO.Path.Combine(Folder, "registry"))
+        ' Mono keeps a user's settings under ~/.mono/registry: the tests keep theirs in a scratch folder.
+        GetType(Object).Assembly.GetType("Microsoft.Win32.KeyHandler").GetField("user_store", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, IO.Path.Combine(Folder, "registry"))
         Listener = New HttpListener
         Dim Port As Integer = New Random().Next(20000, 60000)
         Site = "http://127.0.0.1:" & Port & "/"
@@ -38,7 +41,9 @@ Public Class Harness
         Do
             Dim Context As HttpListenerContext = Listener.GetContext()
             Dim Body As String = Nothing
+            If Context.Request.Url.AbsolutePath = "/slow.html" Then Thread.Sleep(5000)
             SyncLock Pages
+                Hits(Context.Request.Url.AbsolutePath) = If(Hits.ContainsKey(Context.Request.Url.AbsolutePath), Hits(Context.Request.Url.AbsolutePath), 0) + 1
                 If Not Pages.TryGetValue(Context.Request.Url.AbsolutePath, Body) Then Context.Response.StatusCode = 404 : Body = "<html><head><title>Not Found</title></head></html>"
             End SyncLock
             Dim Data As Byte() = Text.Encoding.UTF8.GetBytes(Body)
@@ -55,9 +60,19 @@ Public Class Harness
         Return Site & path.TrimStart("/"c)
     End Function
 
+    ''' <summary>Raises a control's own protected event method, as a click or key press does.</summary>
+    Public Shared Sub Raise(ByVal target As Control, ByVal name As String, ByVal e As EventArgs)
+        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {e})
+    End Sub
+
+    Public Shared Sub Press(ByVal target As Control, ByVal key As Keys)
+        Raise(target, "OnKeyDown", New KeyEventArgs(key))
+        Raise(target, "OnKeyUp", New KeyEventArgs(key))
+    End Sub
+
     ''' <summary>Forgets the saved settings, history and bookmarks, as on a first run.</summary>
     Public Shared Sub FirstRun()
-        If IO.Directory.Exists(IO.Path.Combine(Folder, "registry")) Then IO.Directory.Delete(IO.Path.Combine(Folder, "registry"), True)
+        If GetAllSettings("Firefly", "settings") IsNot Nothing Then DeleteSetting("Firefly")
         For Each Name As String In {"fireflyhist.ini", "bookmarks.ini"}
             IO.File.Delete(IO.Path.Combine(Folder, Name))
         Next
@@ -71,19 +86,31 @@ Public Class Harness
         Argv.Add(IO.Path.Combine(Folder, "Firefly.exe"))
         Argv.AddRange(args)
         mono_runtime_set_main_args(Argv.Count, Argv.ToArray)
-        UiThread = New Thread(Sub() Call New My.MyApplication().Run(args))
+        UiThread = New Thread(Sub() Call New Program(Me).Run(args))
         UiThread.SetApartmentState(ApartmentState.STA)
         UiThread.Start()
         Dim Until As Date = Now.AddSeconds(30)
         Do While Form Is Nothing And Now < Until
             Thread.Sleep(100)
-            For Each Open As Form In Application.OpenForms
-                If TypeOf Open Is Form1 Then Form = Open
-            Next
         Loop
         WaitFor(Function() Form.IsHandleCreated AndAlso Form.Timer1.Enabled)
         Settle()
     End Sub
+
+    ''' <summary>My.MyApplication as it is, telling the harness which main window it made.</summary>
+    Private Class Program
+        Inherits My.MyApplication
+        Dim Owner As Harness
+
+        Public Sub New(ByVal owner As Harness)
+            Me.Owner = owner
+        End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            MyBase.OnCreateMainForm()
+            Owner.Form = MainForm
+        End Sub
+    End Class
 
     ''' <summary>Runs work on Firefly's UI thread.</summary>
     Public Function Ui(Of T)(ByVal work As Func(Of T)) As T

@@ -8,7 +8,7 @@ Namespace Mono.WebKit
     Public Class Engine
         Implements INavigation
         Dim Host As System.Windows.Forms.Control
-        Dim Loader As WebClient
+        Dim Loading As Object
         Dim History As New List(Of String)
         Dim Position As Integer = -1
         Dim Page As Page
@@ -84,44 +84,43 @@ Namespace Mono.WebKit
         ''' A load that is stopped raises no more events; the page shown stays.
         ''' </summary>
         Public Sub [Stop]() Implements INavigation.Stop
-            If Loader IsNot Nothing Then Loader.CancelAsync()
-            Loader = Nothing
+            Loading = Nothing
         End Sub
 
+        ''' <summary>
+        ''' Fetches the current history entry on a worker thread. A page that cannot be fetched still
+        ''' ends its load, with an empty title. LoadCommited comes after LoadFinished, because Mono's
+        ''' WebBrowser only gives out the document, and so DocumentTitle, once LoadFinished has
+        ''' marked it ready.
+        ''' </summary>
         Private Sub Fetch()
             Dim Url As String = History(Position)
-            [Stop]()
-            Loader = New WebClient
-            AddHandler Loader.DownloadDataCompleted, AddressOf Fetched
+            Dim Load As New Object
+            Loading = Load
             OnUi(Sub()
                      RaiseEvent LoadStarted(Me, New LoadStartedEventArgs(Url, ""))
                      RaiseEvent StatusChanged(Me, New StatusChangedEventArgs("Loading " & Url, 0))
                  End Sub)
-            Loader.DownloadDataAsync(New Uri(Url), Url)
+            Threading.ThreadPool.QueueUserWorkItem(Sub() Fetched(Load, Url))
         End Sub
 
-        ''' <summary>
-        ''' A page that cannot be fetched still ends its load, with an empty title. LoadCommited
-        ''' comes after LoadFinished, because Mono's WebBrowser only gives out the document, and so
-        ''' DocumentTitle, once LoadFinished has marked it ready.
-        ''' </summary>
-        Private Sub Fetched(ByVal sender As Object, ByVal e As DownloadDataCompletedEventArgs)
-            If sender IsNot Loader OrElse e.Cancelled Then Exit Sub
-            Loader = Nothing
-            Dim Url As String = e.UserState
+        Private Sub Fetched(ByVal load As Object, ByVal url As String)
             Dim Title As String = ""
             Dim Status As String = "Done"
-            If e.Error Is Nothing Then
-                Dim Found As Match = Regex.Match(Text.Encoding.UTF8.GetString(e.Result), "<title[^>]*>(.*?)</title>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            Try
+                Dim Html As String = Text.Encoding.UTF8.GetString(New WebClient().DownloadData(New Uri(url)))
+                Dim Found As Match = Regex.Match(Html, "<title[^>]*>(.*?)</title>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
                 If Found.Success Then Title = WebUtility.HtmlDecode(Found.Groups(1).Value).Trim
-            Else
-                Status = e.Error.Message
-            End If
+            Catch ex As System.Exception
+                Status = ex.Message
+            End Try
             OnUi(Sub()
-                     Page = New Page With {.Url = Url, .Title = Title}
+                     If load IsNot Loading Then Exit Sub
+                     Loading = Nothing
+                     Page = New Page With {.Url = url, .Title = Title}
                      RaiseEvent StatusChanged(Me, New StatusChangedEventArgs(Status, 0))
-                     RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(Url))
-                     RaiseEvent LoadCommited(Me, New LoadCommitedEventArgs(Url))
+                     RaiseEvent LoadFinished(Me, New LoadFinishedEventArgs(url))
+                     RaiseEvent LoadCommited(Me, New LoadCommitedEventArgs(url))
                  End Sub)
         End Sub
 
