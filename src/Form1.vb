@@ -117,7 +117,7 @@ Public Class Form1
             ' Str gives a leading space for non-negative numbers, so the file name contains a
             ' space before the digits. Load builds the name the same way, so both sides must keep
             ' using Str.
-            SiteIcon1.Image.Save(My.Application.Info.DirectoryPath & "\histimages" & CStr(Str(YY)) & ".bmp")
+            SiteIcon1.Image.Save(My.Application.Info.DirectoryPath & "/histimages" & CStr(Str(YY)) & ".bmp")
             YY = YY + 1
         Next
         FileClose(1)
@@ -135,7 +135,7 @@ Public Class Form1
             PrintLine(1, S)
 
             SiteIcon1.Image = BookImage.Images(XX).Clone
-            SiteIcon1.Image.Save(My.Application.Info.DirectoryPath & "\images" & CStr(Str(XX)) & ".bmp")
+            SiteIcon1.Image.Save(My.Application.Info.DirectoryPath & "/images" & CStr(Str(XX)) & ".bmp")
 
         Next
 ' An error in either file loop jumps here. Settings are still saved below.
@@ -239,7 +239,7 @@ L0:
                 End If
                 History(SiteCount) = SiteText
                 URLHistory(SiteCount) = S
-                SiteIcon1.ImageLocation = My.Application.Info.DirectoryPath & "\histimages" & CStr(Str(SiteCount)) & ".bmp"
+                SiteIcon1.ImageLocation = My.Application.Info.DirectoryPath & "/histimages" & CStr(Str(SiteCount)) & ".bmp"
                 SiteIcon1.Load()
                 ' The image key is the history slot number as a string. List items refer to it by
                 ' ImageKey = CStr(index).
@@ -1822,7 +1822,7 @@ L0:
                         PrintLine(1, S)
 
                         SiteIcon1.Image = BookImage.Images(XX).Clone
-                        SiteIcon1.Image.Save(My.Application.Info.DirectoryPath + "\images" + CStr(Str(XX)) + ".bmp")
+                        SiteIcon1.Image.Save(My.Application.Info.DirectoryPath + "/images" + CStr(Str(XX)) + ".bmp")
 
                     Next
 
@@ -2121,11 +2121,11 @@ L2:
                 item.SubItems.Add(S)
                 BookmarkWin.Book1.Items.Add(item)
 
-                SiteIcon1.ImageLocation = My.Application.Info.DirectoryPath + "\images" + CStr(Str(BookIndex)) + ".bmp"
+                SiteIcon1.ImageLocation = My.Application.Info.DirectoryPath + "/images" + CStr(Str(BookIndex)) + ".bmp"
                 SiteIcon1.Load()
 
                 BookImage.Images.Add(BookIndex, SiteIcon1.Image)
-                BigSiteIcon.ImageLocation = My.Application.Info.DirectoryPath + "\images" + CStr(Str(BookIndex)) + ".bmp"
+                BigSiteIcon.ImageLocation = My.Application.Info.DirectoryPath + "/images" + CStr(Str(BookIndex)) + ".bmp"
                 BigSiteIcon.Load()
                 BigImageList.Images.Add(BookIndex, BigSiteIcon.Image)
 

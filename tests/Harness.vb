@@ -16,8 +16,13 @@ Public Class Harness
     Public Shared ReadOnly Hits As New Dictionary(Of String, Integer)
     Public Shared Site As String
     Shared Listener As HttpListener
+    ''' <summary>
+    ''' Every run of the program uses this one thread: Mono's WinForms posts asynchronous work
+    ''' (WebClient, PictureBox) to the thread that first made a synchronization context.
+    ''' </summary>
+    Shared ReadOnly Runs As New Concurrent.BlockingCollection(Of Action)
     Public Form As Form1
-    Dim UiThread As Thread
+    Dim Ended As New ManualResetEvent(False)
 
     <DllImport("__Internal")>
     Shared Function mono_runtime_set_main_args(ByVal argc As Integer, <MarshalAs(UnmanagedType.LPArray, ArraySubType:=UnmanagedType.LPStr)> ByVal argv As String()) As Integer
@@ -35,6 +40,14 @@ Public Class Harness
         Dim Server As New Thread(AddressOf Serve)
         Server.IsBackground = True
         Server.Start()
+        Dim UiThread As New Thread(Sub()
+                                       For Each Run As Action In Runs.GetConsumingEnumerable()
+                                           Run()
+                                       Next
+                                   End Sub)
+        UiThread.IsBackground = True
+        UiThread.SetApartmentState(ApartmentState.STA)
+        UiThread.Start()
     End Sub
 
     Shared Sub Serve()
@@ -61,8 +74,27 @@ Public Class Harness
     End Function
 
     ''' <summary>Raises a control's own protected event method, as a click or key press does.</summary>
-    Public Shared Sub Raise(ByVal target As Control, ByVal name As String, ByVal e As EventArgs)
-        GetType(Control).GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {e})
+    Public Shared Sub Raise(ByVal target As Object, ByVal name As String, ByVal e As EventArgs)
+        target.GetType.GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, New Object() {e})
+    End Sub
+
+    ''' <summary>
+    ''' Raises an event that opens a message box, without waiting for it, and answers the box with
+    ''' the button named answer.
+    ''' </summary>
+    Public Sub Answer(ByVal target As Object, ByVal name As String, ByVal e As EventArgs, ByVal answer As String)
+        Form.BeginInvoke(Sub() Raise(target, name, e))
+        Dim Box As Button = Nothing
+        WaitFor(Function()
+                    For Each Open As Form In Application.OpenForms
+                        For Each Choice As Control In Open.Controls
+                            If TypeOf Choice Is Button AndAlso Choice.Text.Replace("&", "") = answer AndAlso Open.Visible Then Box = Choice
+                        Next
+                    Next
+                    Return Box IsNot Nothing
+                End Function)
+        Ui(Sub() Box.PerformClick())
+        Settle(500)
     End Sub
 
     Public Shared Sub Press(ByVal target As Control, ByVal key As Keys)
@@ -86,9 +118,16 @@ Public Class Harness
         Argv.Add(IO.Path.Combine(Folder, "Firefly.exe"))
         Argv.AddRange(args)
         mono_runtime_set_main_args(Argv.Count, Argv.ToArray)
-        UiThread = New Thread(Sub() Call New Program(Me).Run(args))
-        UiThread.SetApartmentState(ApartmentState.STA)
-        UiThread.Start()
+        Runs.Add(Sub()
+                     Try
+                         Call New Program(Me).Run(args)
+                     Finally
+                         ' A new run starts with new windows, as a new process would.
+                         My.MyProject.Forms.m_BookmarkWin = Nothing
+                         My.MyProject.Forms.m_Notify = Nothing
+                         Ended.Set()
+                     End Try
+                 End Sub)
         Dim Until As Date = Now.AddSeconds(30)
         Do While Form Is Nothing And Now < Until
             Thread.Sleep(100)
@@ -152,9 +191,9 @@ Public Class Harness
 
     ''' <summary>Closes the main window, as the user does, and waits for the program to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
-        If UiThread.IsAlive Then
+        If Not Ended.WaitOne(0) Then
             Ui(Sub() Form.Close())
-            UiThread.Join(30000)
+            Ended.WaitOne(30000)
         End If
     End Sub
 End Class

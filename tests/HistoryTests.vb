@@ -1,0 +1,121 @@
+Public Class HistoryTests
+    Shared Function Entries(ByVal firefly As Harness) As String()
+        Return firefly.Ui(Function()
+                              Dim List As New List(Of String)
+                              For Each Entry As ListViewItem In firefly.Form.ListView1.Items
+                                  List.Add(Entry.Text & " " & Entry.SubItems(1).Text)
+                              Next
+                              Return List.ToArray
+                          End Function)
+    End Function
+
+    ''' <summary>Goes to url and waits until the page has completed, title on its tab.</summary>
+    Shared Sub Visit(ByVal firefly As Harness, ByVal url As String)
+        firefly.Go(url)
+        Dim Title As String = Harness.Pages(New Uri(url).AbsolutePath).Split({"<title>", "</title>"}, StringSplitOptions.None)(1)
+        Assert.True(firefly.WaitFor(Function() firefly.Form.Browser.Url.ToString = url And firefly.Form.TabStrip.TabPages(0).Text = Title))
+    End Sub
+
+    <Fact>
+    Public Sub EachGoFilesThePageLeftAndARepeatMovesToTheNewestPlace()
+        Harness.FirstRun()
+        Dim A As String = Harness.Page("/a.html", "Page A, with comma")
+        Dim B As String = Harness.Page("/b.html", "")
+        Dim C As String = Harness.Page("/c.html", "Page C")
+        Using Firefly As New Harness()
+            Visit(Firefly, A)
+            Visit(Firefly, B)
+            Visit(Firefly, C)
+            Assert.Equal({B & " website", A & " Page A; with comma", "http://www.google.com/ website"}, Entries(Firefly))
+            Visit(Firefly, A)
+            Assert.Equal({C & " Page C", B & " website", A & " Page A; with comma", "http://www.google.com/ website"}, Entries(Firefly))
+            Visit(Firefly, C)
+            Assert.Equal({A & " Page A; with comma", C & " Page C", B & " website", "http://www.google.com/ website"}, Entries(Firefly))
+            Assert.Equal(4, Firefly.Ui(Function() Firefly.Form.ImageList2.Images.Count))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TheHistoryListOpensAnEntryByClickOrEnterAndRightClickClearsIt()
+        Harness.FirstRun()
+        Dim A As String = Harness.Page("/ha.html", "History A")
+        Dim B As String = Harness.Page("/hb.html", "History B")
+        Using Firefly As New Harness()
+            Visit(Firefly, A)
+            Visit(Firefly, B)
+            Visit(Firefly, A)
+            Firefly.Ui(Sub() Harness.Raise(Firefly.Form.DropDownButt, "OnClick", EventArgs.Empty))
+            Assert.True(Firefly.Ui(Function() Firefly.Form.ListView1.Visible))
+            Firefly.Ui(Sub()
+                           Firefly.Form.ListView1.Items(0).Focused = True
+                           Harness.Raise(Firefly.Form.ListView1, "OnClick", EventArgs.Empty)
+                       End Sub)
+            Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "History B"))
+            Firefly.Ui(Sub()
+                           Firefly.Form.ListView1.Items(1).Focused = True
+                           Harness.Raise(Firefly.Form.ListView1, "OnKeyPress", New KeyPressEventArgs(Chr(13)))
+                       End Sub)
+            Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "History A"))
+            Firefly.Answer(Firefly.Form.ListView1, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0), "Yes")
+            Assert.Empty(Entries(Firefly))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub TypingThreeCharactersSuggestsHistoryUrlsAndEnterOpensOne()
+        Harness.FirstRun()
+        Dim A As String = Harness.Page("/suggest-a.html", "Suggested")
+        Dim B As String = Harness.Page("/other.html", "Other")
+        Using Firefly As New Harness()
+            Visit(Firefly, A)
+            Visit(Firefly, B)
+            Firefly.Ui(Sub()
+                           Firefly.Form.UrlBox.Text = "sug"
+                           Harness.Raise(Firefly.Form.UrlBox, "OnKeyUp", New KeyEventArgs(Keys.G))
+                       End Sub)
+            Assert.Equal(New String() {A}, Firefly.Ui(Function() Firefly.Form.SuggestionBox.Items.Cast(Of String).ToArray))
+            Assert.True(Firefly.Ui(Function() Firefly.Form.SuggestionBox.Visible))
+            Firefly.Ui(Sub()
+                           Harness.Raise(Firefly.Form.UrlBox, "OnKeyDown", New KeyEventArgs(Keys.Down))
+                           Firefly.Form.SuggestionBox.SelectedIndex = 0
+                           Harness.Raise(Firefly.Form.SuggestionBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                       End Sub)
+            Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "Suggested"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseSavesWhatTheNextStartRestores()
+        Harness.FirstRun()
+        Dim A As String = Harness.Page("/keep-a.html", "Kept A")
+        Dim B As String = Harness.Page("/keep-b.html", "Kept B")
+        Dim Home As String = Harness.Page("/keep-home.html", "Kept Home")
+        Using Firefly As New Harness()
+            Visit(Firefly, A)
+            Visit(Firefly, B)
+            Firefly.Ui(Sub() Firefly.Form.UrlBox.Text = Home)
+            Firefly.Answer(Firefly.Form.ToolStripButton3, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0), "Yes")
+            Firefly.Ui(Sub()
+                           Firefly.Form.WindowState = FormWindowState.Normal
+                           Firefly.Form.Bounds = New Drawing.Rectangle(40, 30, 900, 600)
+                           Firefly.Form.ToolStripButton5.PerformClick()
+                       End Sub)
+            Firefly.Settle()
+            Firefly.Ui(Sub() Firefly.Form.TabStrip.SelectedIndex = 1)
+            Firefly.Go(B)
+            Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser2.Url IsNot Nothing AndAlso Firefly.Form.Browser2.Url.ToString = B))
+            Firefly.Ui(Sub() Firefly.Form.ToolStripButton9.PerformClick())
+        End Using
+        Assert.True(IO.File.Exists(IO.Path.Combine(Harness.Folder, "histimages 0.bmp")))
+        Using Firefly As New Harness()
+            Assert.Equal({"http://www.google.com/ website", A & " Kept A"}, Entries(Firefly))
+            Assert.Equal(2, Firefly.Ui(Function() Firefly.Form.ImageList2.Images.Count))
+            Assert.Equal(New Drawing.Rectangle(40, 30, 900, 600), Firefly.Ui(Function() Firefly.Form.Bounds))
+            Assert.Equal(2, Firefly.Ui(Function() Firefly.Form.TabStrip.TabCount))
+            Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser2.Url IsNot Nothing AndAlso Firefly.Form.Browser2.Url.ToString = B))
+            Assert.True(Firefly.Ui(Function() Firefly.Form.Browser2.Left > Firefly.Form.Browser.Left))
+            Firefly.Ui(Sub() Firefly.Form.ToolStripButton3.PerformClick())
+            Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "Kept Home"))
+        End Using
+    End Sub
+End Class
