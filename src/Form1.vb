@@ -1998,9 +1998,10 @@ L0:
         End If
 ' Reached when the download was not a usable image. The file is then read as text, assuming the
 ' server returned a page instead. The quoted value after the last "href" found becomes the image
-' location.
+' location. L0 is also reached through an error, when no image has loaded yet: that handler is
+' closed first, so that the handlers below take the errors of reading the file.
 L0:
-
+        On Error GoTo -1
         Wait(100)
 
         On Error GoTo L2
@@ -2018,13 +2019,14 @@ L0:
                     S = Mid$(S, YY + 1)
                     XX = InStr(S, Chr(34))
                     S = Mid$(S, 1, XX - 1)
+                    Dummy = S
                     Match = True
                 End If
 
             End If
 
         Loop
-        If Match Then SiteIcon1.ImageLocation = S
+        If Match Then SiteIcon1.ImageLocation = Dummy
 
 L1:
 

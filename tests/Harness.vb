@@ -12,7 +12,7 @@ Imports System.Threading
 Public Class Harness
     Implements IDisposable
     Public Shared ReadOnly Folder As String = IO.Path.GetDirectoryName(GetType(Form1).Assembly.Location)
-    Public Shared ReadOnly Pages As New Dictionary(Of String, String)
+    Public Shared ReadOnly Pages As New Dictionary(Of String, Byte())
     Public Shared ReadOnly Hits As New Dictionary(Of String, Integer)
     Public Shared Site As String
     Shared Listener As HttpListener
@@ -53,22 +53,26 @@ Public Class Harness
     Shared Sub Serve()
         Do
             Dim Context As HttpListenerContext = Listener.GetContext()
-            Dim Body As String = Nothing
+            Dim Body As Byte() = Nothing
             If Context.Request.Url.AbsolutePath = "/slow.html" Then Thread.Sleep(5000)
             SyncLock Pages
                 Hits(Context.Request.Url.AbsolutePath) = If(Hits.ContainsKey(Context.Request.Url.AbsolutePath), Hits(Context.Request.Url.AbsolutePath), 0) + 1
-                If Not Pages.TryGetValue(Context.Request.Url.AbsolutePath, Body) Then Context.Response.StatusCode = 404 : Body = "<html><head><title>Not Found</title></head></html>"
+                If Not Pages.TryGetValue(Context.Request.Url.AbsolutePath, Body) Then Context.Response.StatusCode = 404 : Body = Text.Encoding.UTF8.GetBytes("<html><head><title>Not Found</title></head></html>")
             End SyncLock
-            Dim Data As Byte() = Text.Encoding.UTF8.GetBytes(Body)
-            Context.Response.OutputStream.Write(Data, 0, Data.Length)
+            Context.Response.OutputStream.Write(Body, 0, Body.Length)
             Context.Response.Close()
         Loop
     End Sub
 
     ''' <summary>Serves a page with the given title at path and gives back its URL.</summary>
     Public Shared Function Page(ByVal path As String, ByVal title As String) As String
+        Return Serve(path, Text.Encoding.UTF8.GetBytes("<html><head><title>" & title & "</title></head><body>" & title & "</body></html>"))
+    End Function
+
+    ''' <summary>Serves data at path and gives back its URL.</summary>
+    Public Shared Function Serve(ByVal path As String, ByVal data As Byte()) As String
         SyncLock Pages
-            Pages(path) = "<html><head><title>" & title & "</title></head><body>" & title & "</body></html>"
+            Pages(path) = data
         End SyncLock
         Return Site & path.TrimStart("/"c)
     End Function

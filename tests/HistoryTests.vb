@@ -12,7 +12,7 @@ Public Class HistoryTests
     ''' <summary>Goes to url and waits until the page has completed, title on its tab.</summary>
     Shared Sub Visit(ByVal firefly As Harness, ByVal url As String)
         firefly.Go(url)
-        Dim Title As String = Harness.Pages(New Uri(url).AbsolutePath).Split({"<title>", "</title>"}, StringSplitOptions.None)(1)
+        Dim Title As String = Text.Encoding.UTF8.GetString(Harness.Pages(New Uri(url).AbsolutePath)).Split({"<title>", "</title>"}, StringSplitOptions.None)(1)
         Assert.True(firefly.WaitFor(Function() firefly.Form.Browser.Url.ToString = url And firefly.Form.TabStrip.TabPages(0).Text = Title))
     End Sub
 
@@ -47,12 +47,12 @@ Public Class HistoryTests
             Firefly.Ui(Sub() Harness.Raise(Firefly.Form.DropDownButt, "OnClick", EventArgs.Empty))
             Assert.True(Firefly.Ui(Function() Firefly.Form.ListView1.Visible))
             Firefly.Ui(Sub()
-                           Firefly.Form.ListView1.Items(0).Focused = True
+                           Firefly.Form.ListView1.FindItemWithText(B).Focused = True
                            Harness.Raise(Firefly.Form.ListView1, "OnClick", EventArgs.Empty)
                        End Sub)
             Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "History B"))
             Firefly.Ui(Sub()
-                           Firefly.Form.ListView1.Items(1).Focused = True
+                           Firefly.Form.ListView1.FindItemWithText(A).Focused = True
                            Harness.Raise(Firefly.Form.ListView1, "OnKeyPress", New KeyPressEventArgs(Chr(13)))
                        End Sub)
             Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "History A"))
