@@ -138,6 +138,7 @@ Public Class Harness
         Loop
         WaitFor(Function() Form.IsHandleCreated AndAlso Form.Timer1.Enabled)
         Settle()
+        WaitFor(Function() Form.SiteIcon1.Image IsNot Nothing)
     End Sub
 
     ''' <summary>My.MyApplication as it is, telling the harness which main window it made.</summary>
@@ -196,6 +197,8 @@ Public Class Harness
     ''' <summary>Closes the main window, as the user does, and waits for the program to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Ended.WaitOne(0) Then
+            ' An icon look-up under way waits on a timer of the window: it is let finish first.
+            Settle()
             Ui(Sub() Form.Close())
             Ended.WaitOne(30000)
         End If

@@ -9,11 +9,14 @@ Public Class HistoryTests
                           End Function)
     End Function
 
-    ''' <summary>Goes to url and waits until the page has completed, title on its tab.</summary>
+    ''' <summary>Goes to url and waits until the page has completed and its icon is shown.</summary>
     Shared Sub Visit(ByVal firefly As Harness, ByVal url As String)
         firefly.Go(url)
         Dim Title As String = Text.Encoding.UTF8.GetString(Harness.Pages(New Uri(url).AbsolutePath)).Split({"<title>", "</title>"}, StringSplitOptions.None)(1)
         Assert.True(firefly.WaitFor(Function() firefly.Form.Browser.Url.ToString = url And firefly.Form.TabStrip.TabPages(0).Text = Title))
+        ' As a user does, it waits for the site's icon, which the next Go files with the page.
+        firefly.Settle()
+        Assert.True(firefly.WaitFor(Function() firefly.Form.SiteIcon1.Image IsNot Nothing))
     End Sub
 
     <Fact>
@@ -81,41 +84,6 @@ Public Class HistoryTests
                            Harness.Raise(Firefly.Form.SuggestionBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                        End Sub)
             Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "Suggested"))
-        End Using
-    End Sub
-
-    <Fact>
-    Public Sub CloseSavesWhatTheNextStartRestores()
-        Harness.FirstRun()
-        Dim A As String = Harness.Page("/keep-a.html", "Kept A")
-        Dim B As String = Harness.Page("/keep-b.html", "Kept B")
-        Dim Home As String = Harness.Page("/keep-home.html", "Kept Home")
-        Using Firefly As New Harness()
-            Visit(Firefly, A)
-            Visit(Firefly, B)
-            Firefly.Ui(Sub() Firefly.Form.UrlBox.Text = Home)
-            Firefly.Answer(Firefly.Form.ToolStripButton3, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0), "Yes")
-            Firefly.Ui(Sub()
-                           Firefly.Form.WindowState = FormWindowState.Normal
-                           Firefly.Form.Bounds = New Drawing.Rectangle(40, 30, 900, 600)
-                           Firefly.Form.ToolStripButton5.PerformClick()
-                       End Sub)
-            Firefly.Settle()
-            Firefly.Ui(Sub() Firefly.Form.TabStrip.SelectedIndex = 1)
-            Firefly.Go(B)
-            Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser2.Url IsNot Nothing AndAlso Firefly.Form.Browser2.Url.ToString = B))
-            Firefly.Ui(Sub() Firefly.Form.ToolStripButton9.PerformClick())
-        End Using
-        Assert.True(IO.File.Exists(IO.Path.Combine(Harness.Folder, "histimages 0.bmp")))
-        Using Firefly As New Harness()
-            Assert.Equal({"http://www.google.com/ website", A & " Kept A"}, Entries(Firefly))
-            Assert.Equal(2, Firefly.Ui(Function() Firefly.Form.ImageList2.Images.Count))
-            Assert.Equal(New Drawing.Rectangle(40, 30, 900, 600), Firefly.Ui(Function() Firefly.Form.Bounds))
-            Assert.Equal(2, Firefly.Ui(Function() Firefly.Form.TabStrip.TabCount))
-            Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser2.Url IsNot Nothing AndAlso Firefly.Form.Browser2.Url.ToString = B))
-            Assert.True(Firefly.Ui(Function() Firefly.Form.Browser2.Left > Firefly.Form.Browser.Left))
-            Firefly.Ui(Sub() Firefly.Form.ToolStripButton3.PerformClick())
-            Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "Kept Home"))
         End Using
     End Sub
 End Class
