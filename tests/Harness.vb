@@ -132,11 +132,12 @@ Public Class Harness
                          Ended.Set()
                      End Try
                  End Sub)
-        Dim Until As Date = Now.AddSeconds(30)
+        ' The first start in a process can be slow (WinForms and fonts set themselves up).
+        Dim Until As Date = Now.AddSeconds(300)
         Do While Form Is Nothing And Now < Until
             Thread.Sleep(100)
         Loop
-        WaitFor(Function() Form.IsHandleCreated AndAlso Form.Timer1.Enabled)
+        WaitFor(Function() Form.IsHandleCreated AndAlso Form.Timer1.Enabled, 120)
         Settle()
         WaitFor(Function() Form.SiteIcon1.Image IsNot Nothing)
     End Sub
