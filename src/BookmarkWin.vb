@@ -65,9 +65,9 @@ L0:
         ' Both sides are lowercased so the match ignores case.
         S = LCase(SearchTextBox.Text)
         Dim i As Integer
-        ' Checks items 0 to BookIndex-3; with BookIndex 5 that is items 0, 1 and 2. Book1 has
+        ' Checks items 0 to BookIndex-2; with BookIndex 5 that is items 0 to 3. Book1 has
         ' MultiSelect off, so only the last match stays selected.
-        For i = 1 To (BookIndex - 2)
+        For i = 1 To (BookIndex - 1)
             If InStr(LCase(Book1.Items.Item(i - 1).Text), S) > 0 Then
                 Book1.Items.Item(i - 1).Selected = True
                 Book1.Items.Item(i - 1).EnsureVisible()
