@@ -239,8 +239,7 @@ L0:
                 End If
                 History(SiteCount) = SiteText
                 URLHistory(SiteCount) = S
-                SiteIcon1.ImageLocation = My.Application.Info.DirectoryPath & "/histimages" & CStr(Str(SiteCount)) & ".bmp"
-                SiteIcon1.Load()
+                SiteIcon1.Load(My.Application.Info.DirectoryPath & "/histimages" & CStr(Str(SiteCount)) & ".bmp")
                 ' The image key is the history slot number as a string. List items refer to it by
                 ' ImageKey = CStr(index).
                 ImageList2.Images.Add(SiteCount, SiteIcon1.Image)

@@ -86,4 +86,59 @@ Public Class HistoryTests
             Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "Suggested"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub RightClickOnHomeAsksAndYesMakesTheBoxTheHomePage()
+        Harness.FirstRun()
+        Dim Home As String = Harness.Page("/new-home.html", "New Home")
+        Dim Other As String = Harness.Page("/not-home.html", "Not Home")
+        Using Firefly As New Harness()
+            For Each Choice As String In {"No", "Yes"}
+                Visit(Firefly, Home)
+                Firefly.Answer(Firefly.Form.ToolStripButton3, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0), Choice)
+                Visit(Firefly, Other)
+                Firefly.Ui(Sub() Firefly.Form.ToolStripButton3.PerformClick())
+                Dim Expected As String = If(Choice = "Yes", Home, "http://www.google.com/")
+                Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser.Url.ToString = Expected))
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CloseSavesHistoryIconsAndSettingsAndTheNextStartRestoresThem()
+        Harness.FirstRun()
+        Dim A As String = Harness.Page("/kept-a.html", "Kept A")
+        Dim B As String = Harness.Page("/kept-b.html", "Kept B")
+        Dim Home As String = Harness.Page("/kept-home.html", "Kept Home")
+        Dim Saved As String()
+        Using Firefly As New Harness()
+            Visit(Firefly, A)
+            Visit(Firefly, Home)
+            Firefly.Answer(Firefly.Form.ToolStripButton3, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0), "Yes")
+            Visit(Firefly, B)
+            Firefly.Ui(Sub() Firefly.Form.ToolStripButton5.PerformClick())
+            Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser2.Url IsNot Nothing))
+            Firefly.Ui(Sub() Firefly.Form.TabStrip.SelectedIndex = 1)
+            Firefly.Settle()
+            Firefly.Go(A)
+            Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser2.Url.ToString = A))
+            Firefly.Ui(Sub()
+                           Firefly.Form.ToolStripButton9.PerformClick()
+                           Firefly.Form.SetBounds(40, 30, 900, 600)
+                       End Sub)
+            Firefly.Settle()
+            Saved = Entries(Firefly)
+        End Using
+        Assert.Equal(Saved.Length, IO.File.ReadAllLines(IO.Path.Combine(Harness.Folder, "fireflyhist.ini")).Length)
+        Using Firefly As New Harness()
+            Assert.Equal(Saved, Entries(Firefly))
+            Assert.Equal(Saved.Length, Firefly.Ui(Function() Firefly.Form.ImageList2.Images.Count))
+            Assert.Equal(New Drawing.Rectangle(40, 30, 900, 600), Firefly.Ui(Function() Firefly.Form.Bounds))
+            Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser.Url.ToString = B And Firefly.Form.Browser2.Url.ToString = A))
+            Assert.False(Firefly.Ui(Function() Firefly.Form.TabStrip.Visible))
+            Assert.True(Firefly.Ui(Function() Firefly.Form.Browser2.Visible))
+            Firefly.Ui(Sub() Firefly.Form.ToolStripButton3.PerformClick())
+            Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser.Url.ToString = Home))
+        End Using
+    End Sub
 End Class
