@@ -1963,6 +1963,9 @@ L0:
         If Zz > 0 Then IconUrl = Mid$(IconUrl, 1, Zz + 3)
 
         IconUrl = IconUrl + "/favicon.ico"
+        ' A page that completes during the waits below sets IconUrl again for its own call, so this
+        ' call keeps the address it looks up.
+        Dim SiteIconUrl As String = IconUrl
         ' IconFoundUrl caches the last icon URL that was resolved, so revisiting the same site
         ' skips the download and keeps the current icon.
         If IconUrl = IconFoundUrl Then Iconbusy = False
@@ -1979,7 +1982,7 @@ L0:
 
         Application.DoEvents()
         On Error GoTo L2
-        My.Computer.Network.DownloadFile(IconUrl, MyPath + "\icontemp.ico")
+        My.Computer.Network.DownloadFile(SiteIconUrl, MyPath + "\icontemp.ico")
 
         On Error GoTo L0
         SiteIcon1.ImageLocation = MyPath + "\icontemp.ico"
@@ -1990,7 +1993,7 @@ L0:
         ' tells the two apart. A real image ends the method here.
         If SiteIcon1.Image.Flags <> SiteIcon1.ErrorImage.Flags Then
 
-            IconFoundUrl = IconUrl
+            IconFoundUrl = SiteIconUrl
             Iconbusy = False
             Exit Sub
 
@@ -2034,7 +2037,7 @@ L1:
         ' to L2, which sets the default icon.
         If Match And SiteIcon1.Image Is SiteIcon1.ErrorImage Then
         Else
-            If Match Then IconFoundUrl = IconUrl
+            If Match Then IconFoundUrl = SiteIconUrl
 
             If Match Then
 
@@ -2062,14 +2065,14 @@ L1:
 
                 End If
             End If
-            IconFoundUrl = IconUrl
+            IconFoundUrl = SiteIconUrl
             Iconbusy = False
             Exit Sub
         End If
 L2:
         SiteIcon1.ImageLocation = MyPath + "\default.ico"
         BigSiteIcon.ImageLocation = MyPath + "\default.ico"
-        IconFoundUrl = IconUrl
+        IconFoundUrl = SiteIconUrl
         Iconbusy = False
         Exit Sub
     End Sub
