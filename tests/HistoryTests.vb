@@ -141,4 +141,22 @@ Public Class HistoryTests
             Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser.Url.ToString = Home))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub CloseKeepsTheNewest70EntriesWithTheirIconsRenumbered()
+        Harness.FirstRun()
+        Dim Lines As New List(Of String)
+        For Entry As Integer = 0 To 74
+            Lines.Add("http://127.0.0.1/entry" & Entry & ".html""Entry " & Entry)
+            IO.File.WriteAllBytes(IO.Path.Combine(Harness.Folder, "histimages " & Entry & ".bmp"), IconTests.Picture(If(Entry < 5, Drawing.Color.Red, Drawing.Color.Blue), Drawing.Imaging.ImageFormat.Bmp))
+        Next
+        IO.File.WriteAllLines(IO.Path.Combine(Harness.Folder, "fireflyhist.ini"), Lines)
+        Using Firefly As New Harness()
+            Assert.Equal(75, Firefly.Ui(Function() Firefly.Form.ListView1.Items.Count))
+        End Using
+        Assert.Equal(Lines.Skip(5), IO.File.ReadAllLines(IO.Path.Combine(Harness.Folder, "fireflyhist.ini")))
+        Using Saved As New Drawing.Bitmap(IO.Path.Combine(Harness.Folder, "histimages 0.bmp"))
+            Assert.True(Saved.GetPixel(8, 8).B > 200 And Saved.GetPixel(8, 8).R < 50)
+        End Using
+    End Sub
 End Class
