@@ -198,7 +198,10 @@ Public Class Harness
     ''' <summary>Closes the main window, as the user does, and waits for the program to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         If Not Ended.WaitOne(0) Then
-            ' An icon look-up under way waits on a timer of the window: it is let finish first.
+            ' Mono's DoEvents takes the quit message that closing the window posts, so the window is
+            ' closed from the main loop only: the pop-up check (DoEvents for each window) is stopped
+            ' and an icon look-up under way (DoEvents while it waits) is let finish first.
+            Ui(Sub() Form.Timer1.Enabled = False)
             Settle()
             Ui(Sub() Form.Close())
             Ended.WaitOne(30000)

@@ -93,13 +93,14 @@ Public Class HistoryTests
         Dim Home As String = Harness.Page("/new-home.html", "New Home")
         Dim Other As String = Harness.Page("/not-home.html", "Not Home")
         Using Firefly As New Harness()
+            Visit(Firefly, Other)
             For Each Choice As String In {"No", "Yes"}
-                Visit(Firefly, Home)
+                Firefly.Ui(Sub() Firefly.Form.UrlBox.Text = Home)
                 Firefly.Answer(Firefly.Form.ToolStripButton3, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0), Choice)
-                Visit(Firefly, Other)
                 Firefly.Ui(Sub() Firefly.Form.ToolStripButton3.PerformClick())
                 Dim Expected As String = If(Choice = "Yes", Home, "http://www.google.com/")
                 Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser.Url.ToString = Expected))
+                Firefly.Settle()
             Next
         End Using
     End Sub

@@ -72,8 +72,12 @@ Namespace Mono.WebKit
             Return True
         End Function
 
+        ''' <summary>
+        ''' Mono's WinForms also calls Refresh when a page is disabled, as a message box opens over
+        ''' it: a disabled page is not loaded again.
+        ''' </summary>
         Public Sub Reload() Implements INavigation.Reload
-            If Position >= 0 Then Fetch()
+            If Position >= 0 And (Host Is Nothing OrElse Host.Enabled) Then Fetch()
         End Sub
 
         Public Sub Reload(ByVal opt As ReloadOption) Implements INavigation.Reload
