@@ -95,7 +95,11 @@ Public Class HistoryTests
         Using Firefly As New Harness()
             Visit(Firefly, Other)
             For Each Choice As String In {"No", "Yes"}
-                Firefly.Ui(Sub() Firefly.Form.UrlBox.Text = Home)
+                ' Typed as a user does, with the focus in the box, where it comes back after the question.
+                Firefly.Ui(Sub()
+                               Firefly.Form.UrlBox.Focus()
+                               Firefly.Form.UrlBox.Text = Home
+                           End Sub)
                 Firefly.Answer(Firefly.Form.ToolStripButton3, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0), Choice)
                 Firefly.Ui(Sub() Firefly.Form.ToolStripButton3.PerformClick())
                 Dim Expected As String = If(Choice = "Yes", Home, "http://www.google.com/")
