@@ -565,7 +565,7 @@ L0:
             BrowserTabs = BrowserTabs + 1
             TabStrip.Controls.Add(New System.Windows.Forms.TabPage)
 
-            TabStrip.SelectTab(BrowserTabs - 1)
+            TabStrip.SelectTab(BrowserTabs)
 
             If Cascade = True Then
                 TabStrip.Visible = False

@@ -123,24 +123,29 @@ Public Class PageTests
     <Fact>
     Public Sub NewTabAddsUpToSixPagesAndTheTabShowsItsPage()
         Harness.FirstRun()
+        Dim First As String = Harness.Page("/tab-one.html", "Tab One")
         Dim Address As String = Harness.Page("/sixth.html", "Sixth")
-        Using Firefly As New Harness()
+        Using Firefly As New Harness(First)
+            Assert.True(Firefly.WaitFor(Function() Firefly.Form.TabStrip.TabPages(0).Text = "Tab One"))
             For i As Integer = 1 To 6
                 Firefly.Ui(Sub() Firefly.Form.ToolStripButton5.PerformClick())
             Next
             Firefly.Settle()
             Assert.Equal(6, Firefly.Ui(Function() Firefly.Form.TabStrip.TabCount))
+            ' The newest page is selected and shown, and a Go from the box opens there.
+            Assert.True(Firefly.Ui(Function() Firefly.Form.TabStrip.SelectedIndex = 5 And Firefly.Form.Browser6.Visible And Not Firefly.Form.Browser.Visible))
             Assert.Equal("http://www.google.com/", Firefly.Ui(Function() Url(Firefly.Form.Browser6)))
+            Firefly.Go(Address)
+            Assert.True(Firefly.WaitFor(Function() Url(Firefly.Form.Browser6) = Address))
+            Assert.Equal(First, Firefly.Ui(Function() Url(Firefly.Form.Browser)))
+            Assert.Equal("Tab One", Firefly.Ui(Function() Firefly.Form.TabStrip.TabPages(0).Text))
+            Firefly.Ui(Sub() Firefly.Form.ToolStripButton4.PerformClick())
+            Assert.True(Firefly.WaitFor(Function() Harness.Hits("/sixth.html") = 2))
             Firefly.Ui(Sub()
                            Firefly.Form.TabStrip.SelectedIndex = 2
                            Harness.Raise(Firefly.Form.TabStrip, "OnClick", EventArgs.Empty)
                        End Sub)
             Assert.True(Firefly.Ui(Function() Firefly.Form.Browser3.Visible And Not Firefly.Form.Browser.Visible))
-            Firefly.Ui(Sub() Firefly.Form.TabStrip.SelectedIndex = 5)
-            Firefly.Go(Address)
-            Assert.True(Firefly.WaitFor(Function() Url(Firefly.Form.Browser6) = Address))
-            Firefly.Ui(Sub() Firefly.Form.ToolStripButton4.PerformClick())
-            Assert.True(Firefly.WaitFor(Function() Harness.Hits("/sixth.html") = 2))
         End Using
     End Sub
 
