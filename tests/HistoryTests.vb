@@ -92,7 +92,14 @@ Public Class HistoryTests
         Harness.FirstRun()
         Dim Home As String = Harness.Page("/new-home.html", "New Home")
         Dim Other As String = Harness.Page("/not-home.html", "Not Home")
+        Dim Second As String = Harness.Page("/second-page.html", "Second Page")
         Using Firefly As New Harness()
+            ' A second page, which the message box must leave as it is too.
+            Firefly.Ui(Sub() Firefly.Form.ToolStripButton5.PerformClick())
+            Firefly.Settle()
+            Firefly.Go(Second)
+            Assert.True(Firefly.WaitFor(Function() Firefly.Form.TabStrip.TabPages(1).Text = "Second Page"))
+            Firefly.Ui(Sub() Firefly.Form.TabStrip.SelectedIndex = 0)
             Visit(Firefly, Other)
             For Each Choice As String In {"No", "Yes"}
                 ' Typed as a user does, with the focus in the box, where it comes back after the question.
@@ -100,12 +107,22 @@ Public Class HistoryTests
                                Firefly.Form.UrlBox.Focus()
                                Firefly.Form.UrlBox.Text = Home
                            End Sub)
+                Dim Caption As String = Firefly.Caption
+                Dim Loads As Integer() = {Harness.Hits("/not-home.html"), Harness.Hits("/second-page.html")}
                 Firefly.Answer(Firefly.Form.ToolStripButton3, "OnMouseDown", New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0), Choice)
+                ' Closing the box loads no page again, so the window still shows the selected one.
+                Assert.Equal(Loads, {Harness.Hits("/not-home.html"), Harness.Hits("/second-page.html")})
+                Assert.Equal(Caption, Firefly.Caption)
                 Firefly.Ui(Sub() Firefly.Form.ToolStripButton3.PerformClick())
                 Dim Expected As String = If(Choice = "Yes", Home, "http://www.google.com/")
                 Assert.True(Firefly.WaitFor(Function() Firefly.Form.Browser.Url.ToString = Expected))
                 Firefly.Settle()
             Next
+            ' Refresh still loads the selected page, once.
+            Firefly.Ui(Sub() Firefly.Form.ToolStripButton4.PerformClick())
+            Firefly.Settle()
+            Assert.Equal(2, Harness.Hits("/new-home.html"))
+            Assert.Equal(1, Harness.Hits("/second-page.html"))
         End Using
     End Sub
 

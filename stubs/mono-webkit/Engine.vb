@@ -8,6 +8,7 @@ Namespace Mono.WebKit
     Public Class Engine
         Implements INavigation
         Dim Host As System.Windows.Forms.Control
+        Dim HostEnabled As Boolean = True
         Dim Loading As Object
         Dim History As New List(Of String)
         Dim Position As Integer = -1
@@ -73,11 +74,15 @@ Namespace Mono.WebKit
         End Function
 
         ''' <summary>
-        ''' Mono's WinForms also calls Refresh when a page is disabled, as a message box opens over
-        ''' it: a disabled page is not loaded again.
+        ''' Mono's WinForms also calls Refresh when a page is disabled or enabled again, as a message
+        ''' box opens over it and closes: a page whose Enabled state changed is not loaded again.
         ''' </summary>
         Public Sub Reload() Implements INavigation.Reload
-            If Position >= 0 And (Host Is Nothing OrElse Host.Enabled) Then Fetch()
+            If Host IsNot Nothing AndAlso Host.Enabled <> HostEnabled Then
+                HostEnabled = Host.Enabled
+            ElseIf Position >= 0 Then
+                Fetch()
+            End If
         End Sub
 
         Public Sub Reload(ByVal opt As ReloadOption) Implements INavigation.Reload
