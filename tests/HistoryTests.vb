@@ -120,9 +120,9 @@ Public Class HistoryTests
             Next
             ' Refresh still loads the selected page, once.
             Firefly.Ui(Sub() Firefly.Form.ToolStripButton4.PerformClick())
+            Assert.True(Firefly.WaitFor(Function() Harness.Hits("/new-home.html") = 2))
             Firefly.Settle()
-            Assert.Equal(2, Harness.Hits("/new-home.html"))
-            Assert.Equal(1, Harness.Hits("/second-page.html"))
+            Assert.Equal({2, 1}, {Harness.Hits("/new-home.html"), Harness.Hits("/second-page.html")})
         End Using
     End Sub
 
