@@ -46,6 +46,7 @@ Public Class Form1
     ''' ExistingIE holds handles of matching windows seen earlier. The blocker leaves these open.
     ''' </summary>
     Dim ExistingIE(100) As Integer
+    Dim IEptr As Integer
     Dim Found As Boolean
     Dim XX As Int16
 
@@ -207,12 +208,14 @@ L0:
 
                 nam = LCase(Strings.Left(nam, Len(nam) - 1))
                 If InStr(nam, "internet explorer") <> 0 Then
-                    ExistingIE(ptr) = Whnd
-                    ptr = ptr + 1
+                    If IEptr > UBound(ExistingIE) Then ReDim Preserve ExistingIE(IEptr)
+                    ExistingIE(IEptr) = Whnd
+                    IEptr = IEptr + 1
                 End If
                 If InStr(nam, "mozilla firefox") <> 0 Then
-                    ExistingIE(ptr) = Whnd
-                    ptr = ptr + 1
+                    If IEptr > UBound(ExistingIE) Then ReDim Preserve ExistingIE(IEptr)
+                    ExistingIE(IEptr) = Whnd
+                    IEptr = IEptr + 1
                 End If
             End If
 
@@ -476,7 +479,7 @@ L0:
                 Browser6.Top = (Me.Height - 5) \ 2
                 Browser6.Width = (Me.Width - 25) * 0.33
                 Browser6.Height = (Me.Height - 105) \ 2
-                Browser6.Visible = True
+                Browser6.Visible = BrowserTabs > 4
             ElseIf BrowserTabs > 1 Then
 
                 Browser.Left = 5
@@ -500,7 +503,7 @@ L0:
                 Browser4.Top = (Me.Height - 5) \ 2
                 Browser4.Width = (Me.Width - 25) * 0.5
                 Browser4.Height = (Me.Height - 105) \ 2
-                Browser4.Visible = True
+                Browser4.Visible = BrowserTabs > 2
 
             ElseIf BrowserTabs = 1 Then
 
@@ -1021,7 +1024,7 @@ L0:
         ' call for the same page from adding a duplicate entry.
         If BackLash <> "" And BackLash <> UrlBox.Text Then
             If HistPointer > 0 Then
-                For XX = HistPointer To 0 Step -1
+                For XX = HistPointer - 1 To 0 Step -1
                     ToolStripDropDownButton1.DropDownItems(XX + 1).Visible = True
                     ToolStripDropDownButton1.DropDownItems(XX + 1).Text = ToolStripDropDownButton1.DropDownItems(XX).Text
                     ToolStripDropDownButton1.DropDownItems(XX + 1).Image = ToolStripDropDownButton1.DropDownItems(XX).Image
@@ -1029,7 +1032,7 @@ L0:
             End If
             ToolStripDropDownButton1.DropDownItems(0).Image = SiteIcon1.Image
             ToolStripDropDownButton1.DropDownItems(0).Text = BackLash
-            If HistPointer < 12 Then HistPointer = HistPointer + 1
+            If HistPointer < 11 Then HistPointer = HistPointer + 1
         End If
 ' BackLash always ends as the current box text, even when the item shift raises an error.
 L0:
@@ -1339,6 +1342,7 @@ L0:
 
         If Match = False And InStr(LastUrl, "http") > 0 Then
 
+            If SiteCount > UBound(History) Then ReDim Preserve History(SiteCount), URLHistory(SiteCount)
             History(SiteCount) = SiteText
             URLHistory(SiteCount) = LastUrl
             ImageList2.Images.Add(SiteCount, SiteIcon1.Image)
@@ -1382,7 +1386,7 @@ L0:
             UrlBox.Text = "http://www." + UrlBox.Text + ".com"
             Button1_Click(sender, e)
         End If
-        If e.KeyCode = Keys.Enter Then Button1_Click(sender, e)
+        If e.KeyCode = Keys.Enter And Not e.Control Then Button1_Click(sender, e)
 
     End Sub
 
@@ -1393,8 +1397,8 @@ L0:
     ''' <summary>
     ''' Walks every window reachable from this form's first sibling through GW_HWNDNEXT. Caption
     ''' matching is case-insensitive, because both sides are lowercased, and looks for the text
-    ''' anywhere in the caption. A match is closed unless its handle is in ExistingIE entries 0
-    ''' through 10. Any error ends the walk silently at L0.
+    ''' anywhere in the caption. A match is closed unless its handle is in ExistingIE. Any error ends
+    ''' the walk silently at L0.
     ''' </summary>
     Public Sub CloseWindow(ByVal partialWindowCaption As String)
         On Error GoTo L0
@@ -1413,7 +1417,7 @@ L0:
                 nam = LCase(Strings.Left(nam, Len(nam) - 1))
                 If InStr(nam, partialWindowCaption) <> 0 Then
                     Found = False
-                    For XX = 0 To 10
+                    For XX = 0 To UBound(ExistingIE)
                         If ExistingIE(XX) = Whnd Then
                             Found = True
 
@@ -1434,15 +1438,15 @@ L0:
 L0:
     End Sub
     ''' <summary>
-    ''' Runs for each window the blocker matched. If the handle is this form, or a window this form
-    ''' owns, the End statement stops the whole program at once, and FormClosing does not run.
+    ''' Runs for each window the blocker matched. This form, whose caption is the page title, and
+    ''' the windows it owns are left alone.
     ''' Windows with the WS_DISABLED style bit are left alone. Any other window gets two posted
     ''' messages and then the Notify fade starts.
     ''' </summary>
     Private Sub EndTask(ByRef Whnd As Integer)
 
         If Whnd = Me.Handle.ToInt32 Or GetWindow(Whnd, GW_OWNER) = Me.Handle.ToInt32 Then
-            End
+            Exit Sub
         End If
 
         If (GetWindowLong(Whnd, GWL_STYLE) And WS_DISABLED) Then
@@ -1481,29 +1485,31 @@ L0:
                 nam = LCase(Strings.Left(nam, Len(nam) - 1))
                 If InStr(nam, "internet explorer") <> 0 Then
                     Found = False
-                    For XX = 0 To 100
+                    For XX = 0 To UBound(ExistingIE)
                         If ExistingIE(XX) = Whnd Then
                             Found = True
 
                         End If
                     Next
                     If Found = False Then
-                        ExistingIE(ptr) = Whnd
-                        ptr = ptr + 1
+                        If IEptr > UBound(ExistingIE) Then ReDim Preserve ExistingIE(IEptr)
+                        ExistingIE(IEptr) = Whnd
+                        IEptr = IEptr + 1
                     End If
                 End If
 
                 If InStr(nam, "mozilla firefox") <> 0 Then
                     Found = False
-                    For XX = 0 To 100
+                    For XX = 0 To UBound(ExistingIE)
                         If ExistingIE(XX) = Whnd Then
                             Found = True
 
                         End If
                     Next
                     If Found = False Then
-                        ExistingIE(ptr) = Whnd
-                        ptr = ptr + 1
+                        If IEptr > UBound(ExistingIE) Then ReDim Preserve ExistingIE(IEptr)
+                        ExistingIE(IEptr) = Whnd
+                        IEptr = IEptr + 1
                     End If
                 End If
 
@@ -1627,7 +1633,7 @@ L0:
     End Sub
 
     Private Sub SuggestionBox_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles SuggestionBox.KeyDown
-        If e.KeyCode = Keys.Enter Then
+        If e.KeyCode = Keys.Enter And SuggestionBox.SelectedItem IsNot Nothing Then
             nam = SuggestionBox.SelectedItem.ToString()
             UrlBox.Text = nam
             Button1_Click(sender, e)
@@ -1693,6 +1699,7 @@ L0:
         End If
 
         Form1_Resize(sender, e)
+        RedrawTabs()
     End Sub
 
     Private Sub Browser6_CanGoBackChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Browser6.CanGoBackChanged
@@ -1953,13 +1960,13 @@ L0:
         Match = False
 
         If LCase(Mid$(IconUrl, 1, 3)) = "www" Then IconUrl = "http://" + IconUrl
-        Zz = InStr(IconUrl, ".com")
+        Zz = InStr(IconUrl, ".com/")
         If Zz > 0 Then IconUrl = Mid$(IconUrl, 1, Zz + 3)
-        Zz = InStr(IconUrl, ".gov")
+        Zz = InStr(IconUrl, ".gov/")
         If Zz > 0 Then IconUrl = Mid$(IconUrl, 1, Zz + 3)
-        Zz = InStr(IconUrl, ".edu")
+        Zz = InStr(IconUrl, ".edu/")
         If Zz > 0 Then IconUrl = Mid$(IconUrl, 1, Zz + 3)
-        Zz = InStr(IconUrl, ".org")
+        Zz = InStr(IconUrl, ".org/")
         If Zz > 0 Then IconUrl = Mid$(IconUrl, 1, Zz + 3)
 
         IconUrl = IconUrl + "/favicon.ico"

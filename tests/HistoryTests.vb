@@ -78,8 +78,14 @@ Public Class HistoryTests
                        End Sub)
             Assert.Equal(New String() {A}, Firefly.Ui(Function() Firefly.Form.SuggestionBox.Items.Cast(Of String).ToArray))
             Assert.True(Firefly.Ui(Function() Firefly.Form.SuggestionBox.Visible))
+            ' Enter before a choice is made opens nothing.
             Firefly.Ui(Sub()
                            Harness.Raise(Firefly.Form.UrlBox, "OnKeyDown", New KeyEventArgs(Keys.Down))
+                           Harness.Raise(Firefly.Form.SuggestionBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                       End Sub)
+            Firefly.Settle(500)
+            Assert.Equal("Other", Firefly.Caption)
+            Firefly.Ui(Sub()
                            Firefly.Form.SuggestionBox.SelectedIndex = 0
                            Harness.Raise(Firefly.Form.SuggestionBox, "OnKeyDown", New KeyEventArgs(Keys.Enter))
                        End Sub)

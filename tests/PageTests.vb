@@ -72,17 +72,17 @@ Public Class PageTests
     <Fact>
     Public Sub TheListBesideBackHoldsTheUrlsLeftNewestFirstAndOpensOne()
         Harness.FirstRun()
-        Dim Pages As String() = {Harness.Page("/one.html", "One"), Harness.Page("/two.html", "Two"), Harness.Page("/three.html", "Three")}
+        Dim Pages As String() = Enumerable.Range(0, 14).Select(Function(i) Harness.Page("/list" & i & ".html", "List " & i)).ToArray
         Using Firefly As New Harness()
-            For i As Integer = 0 To 2
+            For i As Integer = 0 To 13
                 Firefly.Go(Pages(i))
-                Dim Title As String = {"One", "Two", "Three"}(i)
+                Dim Title As String = "List " & i
                 Assert.True(Firefly.WaitFor(Function() Firefly.Caption = Title))
             Next
-            Assert.Equal(Pages(1), Firefly.Ui(Function() Firefly.Form.ToolStripMenuItem0.Text))
-            Assert.Equal(Pages(0), Firefly.Ui(Function() Firefly.Form.ToolStripMenuItem1.Text))
-            Firefly.Ui(Sub() Firefly.Form.ToolStripMenuItem1.PerformClick())
-            Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "One"))
+            ' The newest 12 of the 13 pages left, and no empty item.
+            Assert.Equal(Pages.Skip(1).Take(12).Reverse, Firefly.Ui(Function() Firefly.Form.ToolStripDropDownButton1.DropDownItems.Cast(Of ToolStripItem).Where(Function(Item) Item.Available).Select(Function(Item) Item.Text).ToArray))
+            Firefly.Ui(Sub() Firefly.Form.ToolStripMenuItem11.PerformClick())
+            Assert.True(Firefly.WaitFor(Function() Firefly.Caption = "List 1"))
         End Using
     End Sub
 
