@@ -48,7 +48,8 @@ Public Class PopUpTests
         Dim Allowed As New List(Of Process)
         Try
             Using Firefly As New Harness(Pages(0))
-                ' Leaving A a second time finds it first in the history.
+                ' Leaving A a second time finds it in history slot 0, which the history look-up keeps
+                ' in the pointer that the list of windows used to share.
                 For Each Index As Integer In {0, 1, 0, 1}
                     Firefly.Go(Pages(Index))
                     Dim Title As String = {"Seen A", "Seen B"}(Index)
