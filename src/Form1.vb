@@ -118,7 +118,7 @@ Public Class Form1
             ' Str gives a leading space for non-negative numbers, so the file name contains a
             ' space before the digits. Load builds the name the same way, so both sides must keep
             ' using Str.
-            SiteIcon1.Image.Save(My.Application.Info.DirectoryPath & "/histimages" & CStr(Str(YY)) & ".bmp")
+            SiteIcon1.Image.Save(My.Application.Info.DirectoryPath & "/histimages" & Str(YY) & ".bmp")
             YY = YY + 1
         Next
         FileClose(1)
@@ -136,7 +136,7 @@ Public Class Form1
             PrintLine(1, S)
 
             SiteIcon1.Image = BookImage.Images(XX).Clone
-            SiteIcon1.Image.Save(My.Application.Info.DirectoryPath & "/images" & CStr(Str(XX)) & ".bmp")
+            SiteIcon1.Image.Save(My.Application.Info.DirectoryPath & "/images" & Str(XX) & ".bmp")
 
         Next
 ' An error in either file loop jumps here. Settings are still saved below.
@@ -242,7 +242,7 @@ L0:
                 End If
                 History(SiteCount) = SiteText
                 URLHistory(SiteCount) = S
-                SiteIcon1.Load(My.Application.Info.DirectoryPath & "/histimages" & CStr(Str(SiteCount)) & ".bmp")
+                SiteIcon1.Load(My.Application.Info.DirectoryPath & "/histimages" & Str(SiteCount) & ".bmp")
                 ' The image key is the history slot number as a string. List items refer to it by
                 ' ImageKey = CStr(index).
                 ImageList2.Images.Add(SiteCount, SiteIcon1.Image)
@@ -1828,7 +1828,7 @@ L0:
                         PrintLine(1, S)
 
                         SiteIcon1.Image = BookImage.Images(XX).Clone
-                        SiteIcon1.Image.Save(My.Application.Info.DirectoryPath + "/images" + CStr(Str(XX)) + ".bmp")
+                        SiteIcon1.Image.Save(My.Application.Info.DirectoryPath + "/images" + Str(XX) + ".bmp")
 
                     Next
 
@@ -1979,7 +1979,7 @@ L0:
 
         If IconUrl = IconFoundUrl Then Exit Sub
 
-        MyPath = My.Application.Info.DirectoryPath.ToString
+        MyPath = My.Application.Info.DirectoryPath
 
         ' The old temp file is deleted first, so a failed download cannot leave the previous
         ' site's icon to be picked up.
@@ -2132,11 +2132,11 @@ L2:
                 item.SubItems.Add(S)
                 BookmarkWin.Book1.Items.Add(item)
 
-                SiteIcon1.ImageLocation = My.Application.Info.DirectoryPath + "/images" + CStr(Str(BookIndex)) + ".bmp"
+                SiteIcon1.ImageLocation = My.Application.Info.DirectoryPath + "/images" + Str(BookIndex) + ".bmp"
                 SiteIcon1.Load()
 
                 BookImage.Images.Add(BookIndex, SiteIcon1.Image)
-                BigSiteIcon.ImageLocation = My.Application.Info.DirectoryPath + "/images" + CStr(Str(BookIndex)) + ".bmp"
+                BigSiteIcon.ImageLocation = My.Application.Info.DirectoryPath + "/images" + Str(BookIndex) + ".bmp"
                 BigSiteIcon.Load()
                 BigImageList.Images.Add(BookIndex, BigSiteIcon.Image)
 
