@@ -429,10 +429,6 @@ L0:
         SuggestionBox.Width = UrlBox.Width
         LinkText.Width = Me.Width - 20
         LinkText.Top = Me.Height - 55
-        Dim a As New System.Windows.Forms.ColumnHeader
-        With a
-            .Width = UrlBox.Width - 50
-        End With
         If BrowserTabs = 0 Then
             Browser.Top = 50
             Browser.Height = Me.Height - 110
@@ -1673,11 +1669,6 @@ L0:
                 ListView1.MultiSelect = False
                 ListView1.HideSelection = False
                 ListView1.HeaderStyle = ColumnHeaderStyle.Nonclickable
-                Dim a As New System.Windows.Forms.ColumnHeader
-                With a
-                    .TextAlign = HorizontalAlignment.Left
-                    .Width = ListView1.Width - 50
-                End With
                 XX = ListView1.Width * 0.6
                 ListView1.Columns.Add("x", XX, HorizontalAlignment.Left)
                 XX = ListView1.Width * 0.4
@@ -1772,7 +1763,6 @@ L0:
             BookFadeIn = False
             FadeTimer.Enabled = True
 
-            Dim removeError, addError, setError As Exception
             If BookmarkWin.DialogResult = DialogResult.OK Then
                 S = Message
 
@@ -1785,7 +1775,6 @@ L0:
             End If
             If BookmarkWin.DialogResult = DialogResult.No Then
 
-                Dummy = ""
                 S = Message
                 Dummy = MsgBox("Are you sure you want to remove Bookmark " + S + " ?", vbYesNo, "Delete Bookmark")
                 ' MsgBox returns 6 for Yes. The result is held in a string, so it is compared as
@@ -1812,7 +1801,7 @@ L0:
                             Next
                         End If
 
-                    Catch removeError
+                    Catch removeError As Exception
                         MsgBox(removeError.Message)
                         Stop
                     End Try
@@ -1866,7 +1855,6 @@ L0:
 
                 Next
                 UrlBox.Text = S
-                XX = BookmarkWin.Book1.Items.Count
                 ' Reuses row BookIndex-1 if the window already has one, otherwise adds a row.
                 If BookmarkWin.Book1.Items.Count < BookIndex Then
                     BookmarkWin.Book1.Items.Add(SiteText)
@@ -1894,14 +1882,14 @@ L0:
                 If BigImageList.Images.Count < BookIndex + 1 Then
                     Try
                         BigImageList.Images.Add(BookIndex, BigSiteIcon.Image)
-                    Catch addError
+                    Catch
                         BigImageList.Images.Add(BookIndex, DefaultIconPic.Image)
                     End Try
 
                 Else
                     Try
                         BigImageList.Images(BookIndex) = BigSiteIcon.Image
-                    Catch setError
+                    Catch
                         BigImageList.Images(BookIndex) = DefaultIconPic.Image
                     End Try
 
@@ -1923,7 +1911,6 @@ L0:
     ''' fading in. Fading out hides the window once opacity is 0.15 or less.
     ''' </summary>
     Private Sub FadeTimer_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FadeTimer.Tick
-        Dim x As Boolean = True
         Opaq = BookmarkWin.Opacity
         Select Case BookFadeIn
             Case Is = False
@@ -1934,7 +1921,7 @@ L0:
                     BookmarkWin.Visible = False
                     FadeTimer.Enabled = False
                 End If
-            Case Is = x
+            Case Is = True
                 If Opaq < 0.88 Then
                     Opaq = Opaq + 0.15
                     BookmarkWin.Opacity = Opaq
