@@ -1,7 +1,6 @@
 Public Class Form1
     Dim IconFoundUrl As String
     Dim BrowserTabs As Integer
-    Dim NowTab As Integer
     ''' <summary>
     ''' History holds titles and URLHistory holds URLs in parallel slots 0..SiteCount-1, oldest
     ''' first. ImageList2 key n holds the icon for slot n.
@@ -10,21 +9,17 @@ Public Class Form1
     Dim URLHistory(200) As String
     Dim SiteText As String
     Dim SiteCount As Integer
-    Dim AddHistory As Boolean
     Dim Match As Boolean
     Dim ptr As Int16
     Dim HistPointer As Integer
-    Dim LastSite As String
     Dim LastUrl As String
     Dim IconUrl As String
     Dim Cascade As Boolean
     Dim HomePage As String
-    Dim targetBounds As Rectangle
     Dim Zz As Integer
     Dim Dummy As String
     Dim Blocked As Boolean
     Dim OldStatus As String
-    Dim ctr As Int16
     Dim MyPath As String
     Dim BackLash As String
 
@@ -165,11 +160,8 @@ L0:
 
     Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        targetBounds.Width = 16
-        targetBounds.Height = 16
         HomePage = "http://www.google.com"
         BrowserTabs = 0
-        NowTab = 0
         Form1_Resize(sender, e)
         Blocked = True
         Cascade = False
