@@ -1640,7 +1640,7 @@ L0:
     End Sub
 
     Private Sub ListView1_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ListView1.KeyPress
-        If e.KeyChar = Chr(13) Then
+        If e.KeyChar = vbCr Then
             UrlBox.Text = ListView1.FocusedItem.Text
             Button1_Click(sender, e)
         End If
@@ -1743,13 +1743,13 @@ L0:
 
     ''' <summary>
     ''' BookmarkWin is shown without waiting, so this 200 ms poll watches its DialogResult. Any
-    ''' value above None (0) means a button was pressed. OK opens Message, No deletes slot
+    ''' value above None means a button was pressed. OK opens Message, No deletes slot
     ''' SelectItem, and Yes bookmarks the current page.
     ''' </summary>
     Private Sub BookTimer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BookTimer.Tick
 
 
-        If BookmarkWin.DialogResult > 0 Then
+        If BookmarkWin.DialogResult > DialogResult.None Then
 
             BookTimer.Enabled = False
             BookFadeIn = False
@@ -1769,9 +1769,7 @@ L0:
 
                 S = Message
                 Dummy = MsgBox("Are you sure you want to remove Bookmark " + S + " ?", vbYesNo, "Delete Bookmark")
-                ' MsgBox returns 6 for Yes. The result is held in a string, so it is compared as
-                ' "6".
-                If Dummy = "6" Then
+                If Dummy = vbYes Then
                     BookmarkWin.Book1.ListViewItemSorter = Nothing
                     Try
 
@@ -2002,10 +2000,10 @@ L0:
             If InStr(LCase(S), "href") > 0 Then
                 XX = InStr(LCase(S), "href")
                 S = Mid$(S, XX)
-                YY = InStr(S, Chr(34))
+                YY = InStr(S, ControlChars.Quote)
                 If YY > 0 Then
                     S = Mid$(S, YY + 1)
-                    XX = InStr(S, Chr(34))
+                    XX = InStr(S, ControlChars.Quote)
                     S = Mid$(S, 1, XX - 1)
                     Dummy = S
                     Match = True
