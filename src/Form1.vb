@@ -33,7 +33,7 @@ Public Class Form1
     Const GW_OWNER As Short = 4
     Const GWL_STYLE As Short = (-16)
     Const WS_DISABLED As Integer = &H8000000
-    Const WS_CANCELMODE As Integer = &H1F
+    Const WM_CANCELMODE As Integer = &H1F
     Const WM_CLOSE As Integer = &H10
 
     Dim Whnd As Integer
@@ -1441,10 +1441,9 @@ L0:
             Exit Sub
         End If
 
-        ' WS_CANCELMODE holds the cancel-mode message number and is sent as a message, not as a
-        ' style. PostMessage only queues both messages and returns at once, so the target window
-        ' may still exist when this method returns.
-        PostMessage(Whnd, WS_CANCELMODE, 0, 0)
+        ' PostMessage only queues both messages and returns at once, so the target window may still
+        ' exist when this method returns.
+        PostMessage(Whnd, WM_CANCELMODE, 0, 0)
         PostMessage(Whnd, WM_CLOSE, 0, 0)
 
         Notify.Opacity = 1
